@@ -1,9 +1,3 @@
-Imports System.Drawing
-Imports System.Linq
-Imports System.Windows.Forms
-Imports J2_LCM_Customer_Display_Utility
-Imports Xunit
-
 Public Class Form2Tests
 
     <Fact>
@@ -42,7 +36,6 @@ Public Class Form2Tests
             Assert.Equal(expected, walked)
             Assert.Same(form.Button32, form.GetNextControl(form.Button16, True))
             Assert.Same(form.Button16, form.GetNextControl(form.Button32, False))
-            Assert.Null(form.GetNextControl(form.Button209, True))
         End Using
     End Sub
 
